@@ -245,9 +245,9 @@ Public Class Form1
             Else
                 ' individu is an Integer, so the characters before the key letter must form a
                 ' number. The lengths allow for the tag: " FAM" is four characters and " INDI"
-                ' five, so "0 @12U@ FAM" and "0 @12I@ INDI" both give 12.
+                ' and " SOUR" five, so "0 @12U@ FAM", "0 @12I@ INDI" and "0 @12S@ SOUR" give 12.
                 If cle = "U" Then individu = Mid(ligne, 4, Len(ligne) - 9)
-                If cle = "I" Then individu = Mid(ligne, 4, Len(ligne) - 10)
+                If cle = "I" Or cle = "S" Then individu = Mid(ligne, 4, Len(ligne) - 10)
                 quelfic = lequel ' memorise le fichier d'entree
             End If
         Else
@@ -385,7 +385,7 @@ Public Class Form1
                 ' MARC and DIV both set queltype 2 and so feed ddate. Only the checked option is
                 ' read.
                 If B_c.Checked Then queltype = 2 Else queltype = 9
-            Case "DIV "
+            Case "DIV ", "DIV"
                 If B_i.Checked Then queltype = 2 Else queltype = 9
             ' HUSB and WIFE reuse givn and surn, so quelfic 2 writes them in the Epoux and Epouse
             ' columns.
