@@ -173,14 +173,14 @@ Public Class Form1
                     End If
                 End If
                 sortie = sortie + sep + bdate + sep + bbdate + sep
-                sortie = sortie + carspe(bplac) + sep + bsour + sep + supsep(bnote)
+                sortie = sortie + bplac + sep + bsour + sep + supsep(bnote)
                 If B_i.Checked Then
                     sortie = sortie + sep + ddate + sep + bddate + sep
-                    sortie = sortie + carspe(dplac) + sep + dsour + sep + supsep(dnote)
+                    sortie = sortie + dplac + sep + dsour + sep + supsep(dnote)
                 End If
                 If B_c.Checked Then
                     sortie = sortie + sep + ddate + sep + bddate + sep
-                    sortie = sortie + carspe(dplac) + sep + dsour + sep + supsep(dnote)
+                    sortie = sortie + dplac + sep + dsour + sep + supsep(dnote)
                 End If
                 Ecrit_ligne(sortie)
                 cfam = cfam + 1
@@ -342,18 +342,18 @@ Public Class Form1
                 End If
             Case "NOTE"
                 If Microsoft.VisualBasic.Left(ligne, 1) = "1" Then
-                    note = Mid(ligne, 8, Len(ligne) - 7)
+                    note = Mid(ligne, 8)
                     queltype = 0 ' ignore les note de niveau 2
                 Else
-                    If queltype = 1 Then bnote = Mid(ligne, 8, Len(ligne) - 7)
-                    If queltype = 2 Then dnote = Mid(ligne, 8, Len(ligne) - 7)
+                    If queltype = 1 Then bnote = Mid(ligne, 8)
+                    If queltype = 2 Then dnote = Mid(ligne, 8)
                 End If
             Case "CONT"
-                If Microsoft.VisualBasic.Left(ligne, 1) = "1" Then
-                    note = note + " - " + Mid(ligne, 8, Len(ligne) - 7)
+                If Microsoft.VisualBasic.Left(ligne, 1) = "2" Then
+                    note = note + " - " + Mid(ligne, 8)
                 Else
-                    If queltype = 1 Then bnote = bnote + " - " + Mid(ligne, 8, Len(ligne) - 7)
-                    If queltype = 2 Then dnote = dnote + " - " + Mid(ligne, 8, Len(ligne) - 7)
+                    If queltype = 1 Then bnote = bnote + " - " + Mid(ligne, 8)
+                    If queltype = 2 Then dnote = dnote + " - " + Mid(ligne, 8)
                 End If
             Case "TIME"
                 If Len(ligne) > 7 Then
@@ -401,17 +401,18 @@ Public Class Form1
                 End If
             Case "NOTE"
                 If Microsoft.VisualBasic.Left(ligne, 1) = "1" Then
-                    note = Mid(ligne, 8, Len(ligne) - 7)
+                    note = Mid(ligne, 8)
+                    queltype = 0
                 Else
-                    If queltype = 1 Then bnote = Mid(ligne, 8, Len(ligne) - 7)
-                    If queltype = 2 Then dnote = Mid(ligne, 8, Len(ligne) - 7)
+                    If queltype = 1 Then bnote = Mid(ligne, 8)
+                    If queltype = 2 Then dnote = Mid(ligne, 8)
                 End If
             Case "CONT"
-                If Microsoft.VisualBasic.Left(ligne, 1) = "1" Then
-                    note = note + " - " + Mid(ligne, 8, Len(ligne) - 7)
+                If Microsoft.VisualBasic.Left(ligne, 1) = "2" Then
+                    note = note + " - " + Mid(ligne, 8)
                 Else
-                    If queltype = 1 Then bnote = bnote + " - " + Mid(ligne, 8, Len(ligne) - 7)
-                    If queltype = 2 Then dnote = dnote + " - " + Mid(ligne, 8, Len(ligne) - 7)
+                    If queltype = 1 Then bnote = bnote + " - " + Mid(ligne, 8)
+                    If queltype = 2 Then dnote = dnote + " - " + Mid(ligne, 8)
                 End If
             Case "DSCR" : dscr = Mid(ligne, 8, Len(ligne) - 7)
             Case "SOUR"
@@ -566,6 +567,7 @@ Public Class Form1
         ' bytes past the new end. DeleteFile raises when the file is missing, which On Error
         ' Resume Next passes over.
         My.Computer.FileSystem.DeleteFile(csvname)
+        On Error GoTo 0
         FileOpen(oFr, csvname, OpenMode.Binary)
         FilePut(oFr, entete)
         Select Case ligne
@@ -601,8 +603,8 @@ Public Class Form1
         err = "" : ind = True
         If carac = "ANSEL" Then
             ' An ANSEL accent byte comes before the letter it marks. It sets a flag and is not
-            ' copied, and the next matching letter is written as one accented character: 226 then
-            ' "e" gives Chr(233).
+            ' copied, and the next letter is written as one accented character: 226 then "e" gives
+            ' Chr(233). A letter with no accented form here is written plain.
             For ial = 1 To Len(ligne)
                 inal = Asc(Mid(ligne, ial, 1))
                 Select Case inal
@@ -635,6 +637,10 @@ Public Class Form1
                             If egueg Then err = err + Chr(249) : egueg = False : ind = True
                             If egtil Then err = err + Chr(252) : egtil = False : ind = True
                     End Select
+                    If Not ind And inal < 224 Then
+                        err = err + Chr(inal) : ind = True
+                        egueg = False : egmac = False : egcir = False : egtre = False : egtil = False
+                    End If
                 End If 'If ind
             Next ial
         End If

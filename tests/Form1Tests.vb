@@ -48,11 +48,12 @@ Public Class Form1Tests
         f.B_n.Checked = True
         f.B_d.Checked = True
         Dim lignes = Convertit(f, "I", "0 @1I@ INDI", "1 NAME Jean /Dupont/", "2 GIVN Jean", "2 SURN Dupont", "1 SEX M",
-            "1 OCCU Boulanger", "1 BIRT", "2 DATE 12 MAR 1850", "2 PLAC Paris,75000,Seine,IDF,France,", "1 DEAT",
-            "2 DATE 3 APR 1920", "1 FAMS @1U@", "1 FAMS @2U@", "1 FAMC @4U@", "1 DSCR grand", "1 NOTE Boulanger, puis meunier")
+            "1 OCCU Boulanger", "1 BIRT", "2 DATE 12 MAR 1850", "2 PLAC Paris,75000,Seine,IDF,France,", "2 NOTE",
+            "3 CONT a la maison", "3 CONT", "1 DEAT", "2 DATE 3 APR 1920", "1 FAMS @1U@", "1 FAMS @2U@", "1 FAMC @4U@",
+            "1 DSCR grand", "1 NOTE Boulanger, puis meunier", "2 CONT depuis 1880")
         Assert.Equal("GEDCOM,créé par,TestProg, le ,15 DEC 2026, à ,10:00", lignes(0))
-        Assert.Equal("1,Jean,Dupont,M,Boulanger,1,4,grand,Boulanger puis meunier," &
-                     "N,12 MAR 1850,03/12/1850,,Paris,75000,Seine,IDF,France,,,," &
+        Assert.Equal("1,Jean,Dupont,M,Boulanger,1,4,grand,Boulanger puis meunier - depuis 1880," &
+                     "N,12 MAR 1850,03/12/1850,,Paris,75000,Seine,IDF,France,,, - a la maison - ," &
                      "D,3 APR 1920,04/03/1920,,,,,,,,,", lignes(2))
         Assert.Equal(3, lignes.Length)
     End Sub
@@ -62,9 +63,13 @@ Public Class Form1Tests
         Dim f As New Form1
         f.B_m.Checked = True
         f.B_i.Checked = True
-        Dim lignes = Convertit(f, "F", "0 @1U@ FAM", "1 HUSB @1I@", "1 WIFE @2I@", "1 MARR", "2 DATE 5 JUN 1875",
-            "1 DIV", "2 DATE ABT 1890", "0 @2U@ FAM", "1 HUSB @3I@", "1 MARR", "1 DIV Y", "2 DATE 1900")
-        Assert.Equal("1,1,2,,5 JUN 1875,06/05/1875,,,,,,,,,~ 1890,07/01/1890,,,,,,,,", lignes(2))
+        ' A CHAR line before the first record still belongs to the header.
+        Dim lignes = Convertit(f, "F", "1 CHAR ANSEL", "0 @1U@ FAM", "1 HUSB @1I@", "1 WIFE @2I@", "1 MARR",
+            "2 DATE 5 JUN 1875", "2 PLAC Gen" & Chr(225) & "eve,,,,Suisse,", "1 NOTE Union", "2 CONT", "2 CONT heureuse",
+            "2 SOUR @1S@", "1 DIV", "2 DATE ABT 1890", "2 PLAC Gen" & Chr(225) & "eve,,,,Suisse,",
+            "0 @2U@ FAM", "1 HUSB @3I@", "1 MARR", "1 DIV Y", "2 DATE 1900")
+        Assert.Equal("1,1,2,Union -  - heureuse,5 JUN 1875,06/05/1875,Genève,,,,Suisse,,,," &
+                     "~ 1890,07/01/1890,Genève,,,,Suisse,,,", lignes(2))
         Assert.Equal("2,3,,,,01/01/1515,,,,,,,,,~ 1900,07/01/1900,,,,,,,,", lignes(3))
     End Sub
 
@@ -95,6 +100,7 @@ Public Class Form1Tests
         Dim f As New Form1
         f.Exploite_ligne("1 CHAR ANSEL")
         Assert.Equal("été", f.carspe(Chr(226) & "et" & Chr(226) & "e"))
+        Assert.Equal("Emile à", f.carspe(Chr(226) & "Emile " & Chr(225) & "a"))
         f.Exploite_ligne("1 CHAR ANSI")
         Assert.Equal(Chr(226) & "e", f.carspe(Chr(226) & "e"))
     End Sub
@@ -131,8 +137,8 @@ Public Class Form1Tests
         Dim f As New Form1
         f.B_m.Checked = True
         f.B_c.Checked = True
-        Dim cellules = Convertit(f, "F", "0 @1U@ FAM", "1 MARR", "2 DATE 5 JUN 1875", "1 MARC", "2 DATE 1 MAY 1875",
-            "1 DIV", "2 DATE 1890")(2).Split(","c)
-        Assert.Equal({"5 JUN 1875", "1 MAY 1875"}, {cellules(4), cellules(14)})
+        Dim cellules = Convertit(f, "F", "1 CHAR ANSEL", "0 @1U@ FAM", "1 MARR", "2 DATE 5 JUN 1875", "1 MARC",
+            "2 DATE 1 MAY 1875", "2 PLAC Gen" & Chr(225) & "eve", "1 DIV", "2 DATE 1890")(2).Split(","c)
+        Assert.Equal({"5 JUN 1875", "1 MAY 1875", "Genève"}, {cellules(4), cellules(14), cellules(16)})
     End Sub
 End Class
