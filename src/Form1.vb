@@ -594,13 +594,13 @@ Public Class Form1
         Return sans_sep
     End Function
     Public Function carspe(ByVal ligne As String) As String
-        Dim egueg, egmac, egcir, egtre, egtil As Boolean
-        egueg = False : egmac = False : egcir = False : egtre = False : egtil = False
+        Dim grave, aigu, cedille, circonflexe, trema As Boolean
+        grave = False : aigu = False : cedille = False : circonflexe = False : trema = False
         Dim ial As Integer
         Dim inal As Integer
-        Dim ind As Boolean
-        Dim err As String
-        err = "" : ind = True
+        Dim sans_accent As Boolean
+        Dim converti As String
+        converti = "" : sans_accent = True
         If carac = "ANSEL" Then
             ' An ANSEL accent byte comes before the letter it marks. It sets a flag and is not
             ' copied, and the next letter is written as one accented character: 226 then "e" gives
@@ -608,44 +608,44 @@ Public Class Form1
             For ial = 1 To Len(ligne)
                 inal = Asc(Mid(ligne, ial, 1))
                 Select Case inal
-                    Case 226 : egmac = True : ind = False
-                    Case 225 : ind = False : egueg = True
-                    Case 240 : ind = False : egcir = True
-                    Case 227 : egtre = True : ind = False
-                    Case 232 : egtil = True : ind = False
+                    Case 226 : aigu = True : sans_accent = False
+                    Case 225 : sans_accent = False : grave = True
+                    Case 240 : sans_accent = False : cedille = True
+                    Case 227 : circonflexe = True : sans_accent = False
+                    Case 232 : trema = True : sans_accent = False
                 End Select
-                If ind Then
-                    err = err + Chr(inal)
+                If sans_accent Then
+                    converti = converti + Chr(inal)
                 Else
                     Select Case Mid(ligne, ial, 1)
                         Case "a"
-                            If egueg Then err = err + Chr(224) : egueg = False : ind = True
+                            If grave Then converti = converti + Chr(224) : grave = False : sans_accent = True
                         Case "c"
-                            If egcir Then err = err + Chr(231) : egcir = False : ind = True
+                            If cedille Then converti = converti + Chr(231) : cedille = False : sans_accent = True
                         Case "e"
-                            If egueg Then err = err + Chr(232) : egueg = False : ind = True
-                            If egmac Then err = err + Chr(233) : egmac = False : ind = True
-                            If egtre Then err = err + Chr(234) : egtre = False : ind = True
-                            If egtil Then err = err + Chr(235) : egtil = False : ind = True
+                            If grave Then converti = converti + Chr(232) : grave = False : sans_accent = True
+                            If aigu Then converti = converti + Chr(233) : aigu = False : sans_accent = True
+                            If circonflexe Then converti = converti + Chr(234) : circonflexe = False : sans_accent = True
+                            If trema Then converti = converti + Chr(235) : trema = False : sans_accent = True
                         Case "i"
-                            If egtre Then err = err + Chr(238) : egtre = False : ind = True
-                            If egtil Then err = err + Chr(239) : egtil = False : ind = True
+                            If circonflexe Then converti = converti + Chr(238) : circonflexe = False : sans_accent = True
+                            If trema Then converti = converti + Chr(239) : trema = False : sans_accent = True
                         Case "o"
-                            If egtre Then err = err + Chr(244) : egtre = False : ind = True
-                            If egtil Then err = err + Chr(246) : egtil = False : ind = True
+                            If circonflexe Then converti = converti + Chr(244) : circonflexe = False : sans_accent = True
+                            If trema Then converti = converti + Chr(246) : trema = False : sans_accent = True
                         Case "u"
-                            If egueg Then err = err + Chr(249) : egueg = False : ind = True
-                            If egtil Then err = err + Chr(252) : egtil = False : ind = True
+                            If grave Then converti = converti + Chr(249) : grave = False : sans_accent = True
+                            If trema Then converti = converti + Chr(252) : trema = False : sans_accent = True
                     End Select
-                    If Not ind And inal < 224 Then
-                        err = err + Chr(inal) : ind = True
-                        egueg = False : egmac = False : egcir = False : egtre = False : egtil = False
+                    If Not sans_accent And inal < 224 Then
+                        converti = converti + Chr(inal) : sans_accent = True
+                        grave = False : aigu = False : cedille = False : circonflexe = False : trema = False
                     End If
-                End If 'If ind
+                End If 'If sans_accent
             Next ial
         End If
-        If carac = "ANSI" Then err = ligne
-        Return err
+        If carac = "ANSI" Then converti = ligne
+        Return converti
     End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executer.Click
         Dim FichAff As New OpenFileDialog
