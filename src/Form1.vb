@@ -493,7 +493,7 @@ Public Class Form1
     Public Function date_bizarre(ByVal ligne As String) As Date
         Dim res As String = ""
         Dim date_fr As Date = #9/22/1792#
-        Dim fholen As String
+        Dim mois As String
         Dim calen() As String = {"VEND", "BRUM", "FRIM", "NIVO", "PLUV", "VENT", "GERM", "FLOR", "PRAI", "MESS", "THER", "FRUC", "COMP", " "}
         Dim cal_num() As String = {"I", "II", "III", "IV", "V", "VI", "VII", "VIII", "IX", "X", "XI", "XII", "XIII", "XIV"}
         Dim decale() As Double = {0, 365, 730, 1096, 1461, 1826, 2191, 2557, 2922, 3287, 3652, 4018, 4383, 4748, 5113}
@@ -527,8 +527,8 @@ Public Class Form1
                     ' sits at 13 to 15. It is followed by the month code, " an " and a Roman year.
                     If IsNumeric(Mid(ligne, 13, 3)) Then ' bidouillage pour la datation republicaine
                         Dim jj As Byte = CInt(Mid(ligne, 13, 3))
-                        fholen = Mid(ligne, InStr(14, ligne, " ", CompareMethod.Text) + 1, 4)
-                        Dim mhlen As String = Mid(ligne, InStr(14, ligne, " an", CompareMethod.Text) + 4, Len(ligne) - InStr(14, ligne, " an", CompareMethod.Text))
+                        mois = Mid(ligne, InStr(14, ligne, " ", CompareMethod.Text) + 1, 4)
+                        Dim annee As String = Mid(ligne, InStr(14, ligne, " an", CompareMethod.Text) + 4, Len(ligne) - InStr(14, ligne, " an", CompareMethod.Text))
                         ' Day 1 is the first day of the month, so only jj - 1 days are added.
                         date_fr = date_fr.AddDays(jj - 1) ' je ne sais pas pourquoi il y a un jour de décalage
                         ' Each month step adds 30 days, and COMP at index 12 adds 360. decale(li)
@@ -536,8 +536,8 @@ Public Class Form1
                         ' and XI. For 12 BRUM an III: 22 Sep 1792 + 11 + 30 + 730 days = 2 Nov
                         ' 1794.
                         For li As Byte = 0 To 13
-                            If calen(li) = fholen Then date_fr = date_fr.AddDays(30 * li)
-                            If mhlen = cal_num(li) Then date_fr = date_fr.AddDays(decale(li))
+                            If calen(li) = mois Then date_fr = date_fr.AddDays(30 * li)
+                            If annee = cal_num(li) Then date_fr = date_fr.AddDays(decale(li))
                         Next
                         ' Round-trips through the short date text of the current culture. IsDate
                         ' and CDate below read it back with the same culture.
