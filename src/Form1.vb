@@ -647,11 +647,11 @@ Public Class Form1
         If carac = "ANSI" Then converti = ligne
         Return converti
     End Function
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executer.Click
+    Private Sub Executer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executer.Click
         Dim FichAff As New OpenFileDialog
         Dim Ficdir As DirectoryInfo
-        Dim dossier, testsourcex As String
-        Dim entere As Integer
+        Dim dossier, ligne_coupee As String
+        Dim position As Integer
         Dim poursortie As String
         FichAff.Filter = "Fichiers GEDCOM|*.ged"
         FichAff.Title = "Choisir un fichier GEDCOM"
@@ -664,7 +664,7 @@ Public Class Form1
             Exit Sub
         End If
         ' ne pas interdire les familles seules. un des parents fictif ?
-        testsourcex = ""
+        ligne_coupee = ""
         poursortie = ""
 
         GedName = dossier
@@ -729,7 +729,7 @@ Public Class Form1
         End If
 
         enteteS = "Source" + sep + "Document" + sep + "Nom" + sep + "Origine" + sep + "Cote"
-        entere = 1 : testsourcex = ""
+        position = 1 : ligne_coupee = ""
         iFr = FreeFile()
         ' oFr is opened in ouvre_fic for each output file in turn, while the input keeps iFr for
         ' the whole run.
@@ -738,14 +738,14 @@ Public Class Form1
 
         Do
             stmp = New String(" "c, 10000)
-            FileGet(iFr, stmp, entere)
+            FileGet(iFr, stmp, position)
             strRecords = Split(stmp, vbCrLf)
             ' The last piece may be a line cut by the end of the block, so it is not handled here.
             ' Lines must end with CR LF.
             For lngrecord = 0 To UBound(strRecords) - 1
                 Call Exploite_ligne(strRecords(lngrecord))
             Next
-            testsourcex = strRecords(UBound(strRecords))
+            ligne_coupee = strRecords(UBound(strRecords))
             ' An empty first piece is taken as the end of input. The sentinel key "F" makes
             ' Exploite_ligne write the last record and show the totals.
             If strRecords(0) = "" Then
@@ -754,9 +754,9 @@ Public Class Form1
                 Me.Close()
                 Exit Sub
             End If
-            ' The next read starts at the cut line. If it is 37 characters long, entere moves by
+            ' The next read starts at the cut line. If it is 37 characters long, position moves by
             ' 9963.
-            entere = entere + 10000 - Len(testsourcex)
+            position = position + 10000 - Len(ligne_coupee)
         Loop
     End Sub
 
