@@ -650,24 +650,19 @@ Public Class Form1
     Private Sub Executer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Executer.Click
         Dim FichAff As New OpenFileDialog
         Dim Ficdir As DirectoryInfo
-        Dim dossier, ligne_coupee As String
+        Dim ligne_coupee As String
         Dim position As Integer
-        Dim poursortie As String
         FichAff.Filter = "Fichiers GEDCOM|*.ged"
         FichAff.Title = "Choisir un fichier GEDCOM"
-        dossier = ""
         If FichAff.ShowDialog = Windows.Forms.DialogResult.OK Then
             Ficdir = My.Computer.FileSystem.GetDirectoryInfo(FichAff.FileName)
-            dossier = Ficdir.FullName
+            GedName = Ficdir.FullName
         Else
             Me.Close()
             Exit Sub
         End If
         ' ne pas interdire les familles seules. un des parents fictif ?
-        ligne_coupee = ""
-        poursortie = ""
 
-        GedName = dossier
         ' etape 1: repartition des enregistrements par classe
         '                           A corriger pour les fichiers windows comportant un caractère ANSI et non ASCII
         If GedName = Nothing Then
